@@ -6,11 +6,7 @@ Imports Newtonsoft.Json
 Imports Newtonsoft.Json.Linq
 
 
-Public Class FormActivation
-
-    Private Sub FormActivation_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        CheckConnectionStatus()
-    End Sub
+Partial Public Class FormActivation
 
     ''' <summary>
     ''' Async Sub, so Load returns before the check ends; Activate is enabled only after a
@@ -54,7 +50,7 @@ Public Class FormActivation
         End If
 
         ' Lanjutkan pengecekan online
-        Dim isValid = Await IsLicenseOnlineValid(productID, signature)
+        Dim isValid = Await IsHardwareIDRegisteredOnline(signature, productID)
 
         If isValid Then
             ' If creating the folder or writing the file throws, only the error message shows;

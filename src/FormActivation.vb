@@ -5,30 +5,13 @@ Public Class FormActivation
     Dim tooltip As New ToolTip
 
     Private Sub FormActivation_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Call RefreshConnectionStatus()
+        Call CheckConnectionStatus()
         txtProductID.Text = GetHardwareID()
         txtProductID.ReadOnly = True
         Button1.Visible = False
-        ' Runs RefreshConnectionStatus every 5000 ms, the interval set in the designer.
+        ' Runs CheckConnectionStatus every 5000 ms, the interval set in the designer.
         tmrConnection.Start()
     End Sub
-    ''' <summary>
-    ''' Async Sub, so callers return before the check finishes; the labels are set after the await
-    ''' resumes on the UI thread.
-    ''' </summary>
-    Private Async Sub RefreshConnectionStatus()
-        Dim status As Boolean = Await HasInternetConnectionAsync()
-        If status Then
-            lblConnection.Text = "Connected"
-            picStatus.Image = My.Resources.checked
-        Else
-            lblConnection.Text = "Disconnected"
-            picStatus.Image = My.Resources.remove
-        End If
-        ' The IP label is refreshed whether or not the connection check succeeded.
-        lblIP.Text = GetIPAddress()
-    End Sub
-
     Private Sub btnRefresh_Click(sender As Object, e As EventArgs) Handles btnRefresh.Click
         ' Re-reads only the hardware ID; connection status and IP are left to the timer.
         txtProductID.Text = GetHardwareID()
@@ -49,29 +32,15 @@ Public Class FormActivation
         End If
     End Sub
 
-    Private Async Sub btnActivate_Click(sender As Object, e As EventArgs) Handles btnActivate.Click
-        If Await HasInternetConnectionAsync() Then
-            Dim productID As String = txtProductID.Text
-            ' The key is sent exactly as typed, without trimming.
-            Dim activationKey As String = txtActivationKey.Text
-            Dim success As Boolean = Await VerifyAndActivateKeyAsync(productID, activationKey)
-            If success Then
-                MessageBox.Show("Activation successful!", "Success", MessageBoxButtons.OK, MessageBoxIcon.Information)
-            Else
-                MessageBox.Show("Activation failed. Please check your key and try again.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
-            End If
-        Else
-            MessageBox.Show("No internet connection. Please connect and try again.", "Warning", MessageBoxButtons.OK, MessageBoxIcon.Warning)
-        End If
-    End Sub
-
     Private Sub tmrConnection_Tick(sender As Object, e As EventArgs) Handles tmrConnection.Tick
-        Call RefreshConnectionStatus()
+        Call CheckConnectionStatus()
     End Sub
 
     Private Sub FormActivation_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
-        ' Closing this window ends the whole application.
-        Application.Exit()
+        ' Closing this window ends the whole application: as a dialog, through FormMain_Load's
+        ' licence check after it. Application.Exit raises FormClosing again (ApplicationExitCall),
+        ' which must not call it once more.
+        If e.CloseReason <> CloseReason.ApplicationExitCall AndAlso Not Modal Then Application.Exit()
     End Sub
 
     Private Sub btnInfo_Click(sender As Object, e As EventArgs) Handles btnInfo.Click

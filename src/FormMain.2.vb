@@ -142,7 +142,7 @@ Partial Public Class FormMain
         ' Waits at most one second. Closing goes on even if the upload has not finished by then.
         uploadTask.Wait(1000)
 
-        Application.Exit()
+        If e.CloseReason <> CloseReason.ApplicationExitCall Then Application.Exit()
     End Sub
     Public Sub SetLicenseStatus(status As String)
         ' The match is exact and case-sensitive. Any other value, including Nothing, shows
@@ -159,30 +159,6 @@ Partial Public Class FormMain
         txtLogs.AppendText($"[{DateTime.Now.ToString("HH:mm:ss")}] {text}{Environment.NewLine}")
     End Sub
 
-    ''' <summary>
-    ''' The grids must get their columns before the combo boxes are filled. Selecting the first
-    ''' folder raises SelectedIndexChanged, which adds rows to the grid by column name.
-    ''' </summary>
-    Private Async Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Await UploadClientLogToGitHub("ONLINE")
-        InitDummyData()
-
-        SetupDataGridViewColumns(DataGridView1)
-
-        SetupDataGridView(DataGridView2)
-
-        SetupDataGridView(DataGridView3)
-        LoadComboBoxFolder(cmbUpdate, "Firmware\update")
-        LoadComboBoxFolder(cmbFastboot, "Firmware\fastboot")
-        LoadComboBoxFolder(cmbAdnl, "Firmware\adnl")
-
-        ' Handlers are added each time this is called, so calling it twice would play the sound
-        ' twice per click.
-        AddClickSoundToControls(Me)
-        AddClickSoundToGridCheckBox(DataGridView1)
-        AddClickSoundToGridCheckBox(DataGridView2)
-        AddClickSoundToGridCheckBox(DataGridView3)
-    End Sub
     Public Sub AddClickSoundToControls(ByVal ctrl As Control)
         For Each subCtrl As Control In ctrl.Controls
             If TypeOf subCtrl Is Button Then
@@ -213,9 +189,6 @@ Partial Public Class FormMain
                                              End If
                                          End Sub
     End Sub
-    Private Async Function UploadClientLogToGitHub(status As String) As Task
-    End Function
-
     ''' <summary>
     ''' Relative paths are resolved against the current working directory. If the folder is missing,
     ''' the combo keeps its old items.
@@ -338,6 +311,30 @@ Partial Public Class FormMain
     End Sub
     Private Sub USBDeviceRemoved(sender As Object, e As EventArrivedEventArgs)
         Me.Invoke(New Action(Sub() RemoveDevice()))
+    End Sub
+
+    ''' <summary>
+    ''' Refreshes the device status of the open tab through its own routine, so its labels show
+    ''' the device after an arrival.
+    ''' </summary>
+    Private Sub InsertDevice()
+        If TabControl1.SelectedTab Is TabPage1 Then
+            UpdateConnection()
+        ElseIf TabControl1.SelectedTab Is TabPage2 Then
+            FastbootConnection()
+            CheckBootloaderStatus()
+        ElseIf TabControl1.SelectedTab Is TabPage3 Then
+            AdnlConnection()
+        End If
+    End Sub
+
+    ' Refresh yang sama menampilkan DISCONNECT setelah device dicabut
+    Private Sub RemoveDevice()
+        InsertDevice()
+    End Sub
+
+    Private Sub PlayClickSound()
+        System.Media.SystemSounds.Beep.Play()
     End Sub
 
     Private Sub btnRefreshUpdate_Click(sender As Object, e As EventArgs) Handles btnRefreshUpdate.Click

@@ -321,49 +321,6 @@ Partial Public Class FormMain
 
     End Sub
 
-    ''' <summary>
-    ''' Port 5555 is used only while the IP box is enabled (Wi-Fi mode). Otherwise the connect step
-    ''' is skipped and only the devices check runs. After the device is found, the box becomes
-    ''' read-only.
-    ''' </summary>
-    Private Async Sub txtIP_KeyDown(sender As Object, e As KeyEventArgs) Handles txtIP.KeyDown
-        Dim tcpPort As Integer = -1
-
-        If txtIP.Enabled Then
-
-            tcpPort = 5555
-        End If
-
-        If e.KeyCode = Keys.Enter Then
-            e.SuppressKeyPress = True
-
-
-            Dim ip As String = txtIP.Text.Trim()
-            Dim result As String
-            If tcpPort <> -1 Then
-                result = Await Task.Run(Function() FastbootHelper.RunAdbCommand("connect " & ip & ":" & tcpPort))
-                If result.Contains("bad port") Then
-                    txtLogs.AppendText("Gagal: Port tidak valid (" & tcpPort & "). Gunakan angka 1-65535." & Environment.NewLine)
-                Else
-                    txtLogs.Clear()
-                    txtLogs.AppendText(result & Environment.NewLine)
-                End If
-            End If
-
-            If Not String.IsNullOrWhiteSpace(ip) Then
-                Dim checkResult As String = Await Task.Run(Function() FastbootHelper.RunAdbCommand("devices"))
-                txtLogs.Clear()
-                If checkResult.Contains(ip) Then
-                    Await Task.WhenAll(DeviceDetector.DetectDevicesAsync())
-                    txtIP.ReadOnly = True
-                Else
-                    txtLogs.AppendText("Device dengan IP " & ip & " tidak ditemukan." & Environment.NewLine)
-                End If
-            End If
-        End If
-
-    End Sub
-
     Private Sub btnAddAPK_Click(sender As Object, e As EventArgs) Handles btnAddApk.Click
         Using ofd As New OpenFileDialog()
             ofd.Filter = "APK Files (*.apk)|*.apk"

@@ -1,0 +1,50 @@
+Imports System.Reflection
+Imports TelleTo
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Runs private parts of the forms as the program joins them, and pumps the message queue of the
+''' test thread while a form works.
+''' </summary>
+Friend Module FormsHelper
+
+    Friend Function CallPrivate(target As Object, name As String, ParamArray args As Object()) As Object
+        Dim method = target.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
+        Return method.Invoke(target, args)
+    End Function
+
+    ''' <summary>Pumps messages until the condition holds; False when the time runs out.</summary>
+    Friend Function PumpUntil(condition As Func(Of Boolean), Optional timeoutMs As Integer = 20000) As Boolean
+        Dim sw = Stopwatch.StartNew()
+        While Not condition()
+            If sw.ElapsedMilliseconds > timeoutMs Then Return False
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        End While
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' A FormMain set up as FormMain_Load sets it up after the licence check (the USB watcher
+    ''' aside, which WMI cannot start here).
+    ''' </summary>
+    Friend Function NewMainForm() As FormMain
+        Dim form As New FormMain()
+        form.CreateControl()
+        CallPrivate(form, "SetupDataGridViewColumns", form.DataGridView1)
+        CallPrivate(form, "SetupDataGridViewColumns", form.DataGridView2)
+        CallPrivate(form, "SetupDataGridViewColumns", form.DataGridView3)
+        CallPrivate(form, "SetupDataGridView", form.DataGridView4)
+        For Each grid In {form.DataGridView1, form.DataGridView2, form.DataGridView3, form.DataGridView4}
+            Dim manager As New HeaderCheckboxManager(grid, 1, "")
+        Next
+        CallPrivate(form, "LoadComboBoxFolder", form.cmbUpdate, "Firmware\update")
+        CallPrivate(form, "LoadComboBoxFolder", form.cmbFastboot, "Firmware\fastboot")
+        CallPrivate(form, "LoadComboBoxFolder", form.cmbAdnl, "Firmware\adnl")
+        CallPrivate(form, "LoadIPFromConfig")
+        CallPrivate(form, "LoadAPKList")
+        Return form
+    End Function
+
+End Module
