@@ -463,11 +463,11 @@ Partial Public Class FormMain
         If chkEraseData.Checked Then
             ' Erase
             Dim cmdsErase = {
-            "bulkcmd ""setenv -f EnableSelinux permissive",
-            "bulkcmd ""saveenv",
-            "bulkcmd ""amlmmc erase system",
-            "bulkcmd ""amlmmc erase data",
-            "bulkcmd ""amlmmc erase cache"}
+            "bulkcmd ""setenv -f EnableSelinux permissive""",
+            "bulkcmd ""saveenv""",
+            "bulkcmd ""amlmmc erase system""",
+            "bulkcmd ""amlmmc erase data""",
+            "bulkcmd ""amlmmc erase cache"""}
 
             Dim displayErase = {
             "Setenv -f EnableSelinux Permissive",
@@ -562,10 +562,10 @@ Partial Public Class FormMain
         ' commands plus pauses take at least 6 s.
         If chkEnvPreset.Checked Then
             Dim cmdsEnv = {
-            "bulkcmd ""setenv hdmimode 1080p60hz",
-            "bulkcmd ""setenv -f EnableSelinux permissive",
-            "bulkcmd ""setenv firstboot 1",
-            "bulkcmd ""saveenv"}
+            "bulkcmd ""setenv hdmimode 1080p60hz""",
+            "bulkcmd ""setenv -f EnableSelinux permissive""",
+            "bulkcmd ""setenv firstboot 1""",
+            "bulkcmd ""saveenv"""}
 
             Dim displayEnv = {
             "Setenv hdmimode 1080p60hz",

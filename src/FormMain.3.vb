@@ -349,7 +349,7 @@ Partial Public Class FormMain
 
             For i = 0 To commands.Length - 1
                 ' A failed erase is logged but does not stop the partition flashing that follows.
-                Dim result As String = FastbootHelper.RunUpdateCommand(commands(i))
+                Dim result As String = FastbootHelper.RunFastbootCommand(commands(i))
                 Dim success As Boolean = helper.IsSuccess(result)
 
                 AppendLogColoredThreadSafe(labels(i), If(Not success, "Failed", "Success"), Color.Empty)
@@ -732,7 +732,7 @@ Partial Public Class FormMain
         End If
 
         ' At least one ticked row in DataGridView3 is required before the worker starts.
-        Dim adaChecklist As Boolean = DataGridView3.Rows.Cast(Of DataGridViewRow)().Any(Function(r) Not r.IsNewRow AndAlso Convert.ToBoolean(r.Cells("colCheckAdnl").Value) = True)
+        Dim adaChecklist As Boolean = DataGridView3.Rows.Cast(Of DataGridViewRow)().Any(Function(r) Not r.IsNewRow AndAlso Convert.ToBoolean(r.Cells("colCheck").Value) = True)
         If Not adaChecklist Then
             MessageBox.Show("Belum ada file yang dichecklist untuk diflash.", "Checklist Kosong", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             EnableAdnlButtons()

@@ -9,6 +9,31 @@ Imports TelleTo
 ''' </summary>
 Friend Module FormsHelper
 
+    ''' <summary>Closes every modal window that opens while the action runs; returns their captions.</summary>
+    Friend Function AnswerModals(action As Action) As List(Of String)
+        Dim captions As New List(Of String)
+        Using answer As New Timer() With {.Interval = 300}
+            AddHandler answer.Tick, Sub()
+                                        For Each f In Application.OpenForms.Cast(Of Form)().ToList()
+                                            If f.Visible AndAlso f.Modal Then
+                                                captions.Add(f.Text)
+                                                f.Close()
+                                            End If
+                                        Next
+                                    End Sub
+            answer.Start()
+            action()
+        End Using
+        Return captions
+    End Function
+
+    ''' <summary>Everything the log box shows while the test runs, even text a later step replaces.</summary>
+    Friend Function WatchLog(form As FormMain) As Text.StringBuilder
+        Dim written As New Text.StringBuilder()
+        AddHandler form.txtLogs.TextChanged, Sub() written.AppendLine(form.txtLogs.Text)
+        Return written
+    End Function
+
     Friend Function CallPrivate(target As Object, name As String, ParamArray args As Object()) As Object
         Dim method = target.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
         Return method.Invoke(target, args)
@@ -30,6 +55,8 @@ Friend Module FormsHelper
     ''' aside, which WMI cannot start here).
     ''' </summary>
     Friend Function NewMainForm() As FormMain
+        ' As Application.Run does, so the workers report back on this thread.
+        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
         Dim form As New FormMain()
         form.CreateControl()
         CallPrivate(form, "SetupDataGridViewColumns", form.DataGridView1)

@@ -1,0 +1,83 @@
+Imports TelleTo
+
+Public Class FastbootTabTests
+
+    Private Function NewFastbootTab() As FormMain
+        UseNewDevice()
+        UseFirmware("fastboot", "boot.img", "vendor.img")
+        Dim form = NewMainForm()
+        form.TabControl1.SelectedTab = form.TabPage2
+        Return form
+    End Function
+
+    <Fact>
+    Public Sub RefreshThenUnlock_ShowsDeviceAndBootloaderState()
+        Using form = NewFastbootTab()
+            CallPrivate(form, "btnRefreshFbt_Click", form.btnRefreshFbt, EventArgs.Empty)
+            Assert.Equal("TT2025A0001", form.DeviceIDFastboot.Text)
+            Assert.Equal("CONNECTED", form.StatusFastboot.Text)
+            Assert.Equal("LOCKED", form.UnlockedFastboot.Text)
+
+            Dim written = WatchLog(form)
+            CallPrivate(form, "btnUnlockFastboot_Click", form.btnUnlockFastboot, EventArgs.Empty)
+            Assert.Contains("Fastboot Oem Unlock.....Success", written.ToString())
+            Assert.Contains("Fastboot Flashing Unlock.....Success", written.ToString())
+            Assert.Contains("Fastboot Flashing Unlock Critical.....Success", written.ToString())
+            Assert.Contains("Fastboot Get Unlock Ability.....1", written.ToString())
+            Assert.Equal("UNLOCKED", form.UnlockedFastboot.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RebootButtons_LogSuccess()
+        Using form = NewFastbootTab()
+            Dim written = WatchLog(form)
+            CallPrivate(form, "btnRBFastboot_Click", form.btnRBFastboot, EventArgs.Empty)
+            CallPrivate(form, "btnRFFastboot_Click", form.btnRFFastboot, EventArgs.Empty)
+            CallPrivate(form, "btnRSFastboot_Click", form.btnRSFastboot, EventArgs.Empty)
+            Assert.Contains("Reboot Bootloader.....Success", written.ToString())
+            Assert.Contains("Reboot Recovery.....Success", written.ToString())
+            Assert.Contains("Reboot System.....Success", written.ToString())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Flash_ErasesFlashesTickedRowsAndMarksMissingFiles()
+        Using form = NewFastbootTab()
+            Dim started = DateTime.Now
+            CallPrivate(form, "FastbootConnection")
+            form.chkEraseDataFastboot.Checked = True
+            Dim rows = form.DataGridView2.Rows.Cast(Of DataGridViewRow)().OrderBy(Function(r) CStr(r.Cells("colName").Value)).ToList()
+            rows(0).Cells("colCheck").Value = True
+            rows(1).Cells("colCheck").Value = True
+            File.Delete(CStr(rows(1).Cells("colPath").Value))
+
+            CallPrivate(form, "btnFSFastboot_Click", form.btnFSFastboot, EventArgs.Empty)
+            Assert.True(PumpUntil(Function() form.btnFSFastboot.Enabled, 60000))
+
+            Assert.Contains("Erase UserData.....Success", form.txtLogs.Text)
+            Assert.Contains("Erase Cache.....Success", form.txtLogs.Text)
+            Assert.Contains("Erase Metadata.....Success", form.txtLogs.Text)
+            Assert.Contains("Flash Partisi boot.....Success", form.txtLogs.Text)
+            Assert.Equal(100, CInt(rows(0).Cells("colProgress").Value))
+            Assert.Equal("File Tidak Ada", CStr(rows(1).Cells("colEst").Value))
+            Assert.Equal(Color.Orange, rows(1).Cells("colProgress").Style.BackColor)
+            Assert.Single(NewLogs("log-fastboot-", started))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub UsbArrivalAndRemoval_RefreshTheOpenTab()
+        Using form = NewFastbootTab()
+            SetDevice("unlocked", "yes")
+            CallPrivate(form, "InsertDevice")
+            Assert.Equal("CONNECTED", form.StatusFastboot.Text)
+            Assert.Equal("UNLOCKED", form.UnlockedFastboot.Text)
+
+            SetDevice("attached", "no")
+            CallPrivate(form, "RemoveDevice")
+            Assert.Equal("DISCONNECT", form.StatusFastboot.Text)
+        End Using
+    End Sub
+
+End Class
