@@ -1,12 +1,15 @@
 ' Stand-in for the device tools that TelleTo runs from Binaries (update.exe, fastboot.exe,
-' adnl.exe) and for one simulated Android TV box. It tells which tool it is by its own file name
+' adnl.exe, adb.exe; aapt.exe hands on to Debian's aapt) and for one simulated Android TV box. It tells which tool it is by its own file name
 ' and keeps the box in device.txt beside it (made with defaults when missing), so a try can
 ' detach the box or change its slot by editing that file. Answers go to stdout, getvar answers
 ' to stderr as fastboot prints them; exit code 0 on success, 1 on failure.
 Imports System
 Imports System.Collections.Generic
+Imports System.Diagnostics
 Imports System.IO
+Imports System.IO.Compression
 Imports System.Linq
+Imports System.Net
 Imports System.Reflection
 
 Module Program
@@ -17,7 +20,9 @@ Module Program
 
     Private ReadOnly Defaults As String() = {
         "serial=TT2025A0001", "product=p281", "attached=yes", "unlocked=no", "secure=yes",
-        "version-bootloader=01.01.250101", "current-slot=a"}
+        "version-bootloader=01.01.250101", "current-slot=a", "ro.product.model=TT Box",
+        "ro.product.brand=TelleTo", "ro.build.version.release=11", "ro.product.product.manufacturer=TelleTo",
+        "ro.product.build.version.sdk=30", "adb-address="}
 
     Private state As Dictionary(Of String, String)
 
@@ -29,6 +34,8 @@ Module Program
             Case "update" : Return RunUpdate(rest)
             Case "fastboot" : Return RunFastboot(rest)
             Case "adnl" : Return RunAdnl(rest)
+            Case "adb" : Return RunAdb(rest)
+            Case "aapt" : Return RunAapt(rest)
         End Select
         Return Fail("unknown tool " & tool)
     End Function
@@ -152,6 +159,66 @@ Module Program
                 Return WriteImage(args(2), args(3).Substring(3))
         End Select
         Return Fail("unknown command")
+    End Function
+
+    ' adb.exe: connect, disconnect, devices, tcpip, usb, shell getprop, install -r
+    Private Function RunAdb(args As List(Of String)) As Integer
+        If args.Count = 0 Then Return Fail("no command")
+        Select Case args(0)
+            Case "connect"
+                Dim target = If(args.Count > 1, args(1), "")
+                Try
+                    Dns.GetHostAddresses(target.Split(":"c)(0))
+                Catch ex As Exception
+                    Console.WriteLine($"failed to connect to '{target}': {ex.Message}")
+                    Return 1
+                End Try
+                state("adb-address") = target
+                SaveState()
+                Return Say("connected to " & target)
+            Case "disconnect"
+                state("adb-address") = ""
+                SaveState()
+                Return Say("disconnected everything")
+            Case "devices"
+                Console.WriteLine("List of devices attached")
+                If Value("adb-address") <> "" Then Console.WriteLine(Value("adb-address") & vbTab & "device")
+                Return 0
+        End Select
+        If Not Attached Then Return Fail("no devices/emulators found")
+        Select Case args(0)
+            Case "tcpip"
+                Return Say("restarting in TCP mode port: " & If(args.Count > 1, args(1), ""))
+            Case "usb"
+                Return Say("restarting in USB mode")
+            Case "shell"
+                If args.Count < 3 OrElse args(1) <> "getprop" Then Return Fail("only getprop is known")
+                Return Say(If(args(2) = "ro.serialno", Value("serial"), If(args(2).StartsWith("ro."), Value(args(2)), "")))
+            Case "install"
+                ' An APK is a zip archive: anything that does not open as one is refused.
+                Try
+                    Using zip As New ZipArchive(File.OpenRead(args.Last()))
+                        If zip.Entries.Count = 0 Then Return Say("Failure [INSTALL_PARSE_FAILED_NOT_APK]")
+                    End Using
+                Catch ex As Exception
+                    Return Say("Failure [INSTALL_PARSE_FAILED_NOT_APK]")
+                End Try
+                Return Say("Performing Streamed Install", "Success")
+        End Select
+        Return Fail("unknown command")
+    End Function
+
+    ' aapt.exe: dump badging "<apk>", handed on to Debian's aapt
+    Private Function RunAapt(args As List(Of String)) As Integer
+        If args.Count <> 3 OrElse args(0) <> "dump" OrElse args(1) <> "badging" Then Return Fail("only dump badging is known")
+        Dim psi As New ProcessStartInfo("aapt", "dump badging """ & args(2) & """") With {
+            .UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
+        Using proc = Process.Start(psi)
+            Console.Write(proc.StandardOutput.ReadToEnd())
+            Console.Error.Write(proc.StandardError.ReadToEnd())
+            proc.WaitForExit()
+            Return proc.ExitCode
+        End Using
     End Function
 
     ' Sends an image file to a partition of the attached box.

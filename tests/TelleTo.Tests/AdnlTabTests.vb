@@ -47,8 +47,8 @@ Public Class AdnlTabTests
         Using form = NewAdnlTab()
             Dim started = DateTime.Now
             CallPrivate(form, "AdnlConnection")
-            Dim captions = AnswerModals(Sub() CallPrivate(form, "btnFSAdnl_Click", form.btnFSAdnl, EventArgs.Empty))
-            Assert.Equal({"Checklist Kosong"}, captions)
+            Dim messages = AnswerModals(Sub() CallPrivate(form, "btnFSAdnl_Click", form.btnFSAdnl, EventArgs.Empty))
+            Assert.Equal({"Belum ada file yang dichecklist untuk diflash."}, messages)
 
             Dim boot = form.DataGridView3.Rows.Cast(Of DataGridViewRow)().Single(Function(r) CStr(r.Cells("colName").Value) = "boot.img")
             boot.Cells("colCheck").Value = True

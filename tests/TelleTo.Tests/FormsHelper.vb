@@ -9,22 +9,25 @@ Imports TelleTo
 ''' </summary>
 Friend Module FormsHelper
 
-    ''' <summary>Closes every modal window that opens while the action runs; returns their captions.</summary>
-    Friend Function AnswerModals(action As Action) As List(Of String)
-        Dim captions As New List(Of String)
-        Using answer As New Timer() With {.Interval = 300}
-            AddHandler answer.Tick, Sub()
-                                        For Each f In Application.OpenForms.Cast(Of Form)().ToList()
-                                            If f.Visible AndAlso f.Modal Then
-                                                captions.Add(f.Text)
-                                                f.Close()
-                                            End If
-                                        Next
-                                    End Sub
-            answer.Start()
+    ''' <summary>
+    ''' Answers every modal window that opens while the action runs: a message box is closed and
+    ''' its text kept, any other window goes to answer (or is closed). Returns the texts kept.
+    ''' </summary>
+    Friend Function AnswerModals(action As Action, Optional answer As Action(Of Form) = Nothing) As List(Of String)
+        Dim messages As New List(Of String)
+        Using timer As New Timer() With {.Interval = 300}
+            AddHandler timer.Tick, Sub()
+                                       For Each f In Application.OpenForms.Cast(Of Form)().ToList()
+                                           If Not f.Visible OrElse Not f.Modal Then Continue For
+                                           Dim text = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
+                                           If text IsNot Nothing Then messages.Add(CStr(text.GetValue(f)))
+                                           If text Is Nothing AndAlso answer IsNot Nothing Then answer(f) Else f.Close()
+                                       Next
+                                   End Sub
+            timer.Start()
             action()
         End Using
-        Return captions
+        Return messages
     End Function
 
     ''' <summary>Everything the log box shows while the test runs, even text a later step replaces.</summary>
@@ -32,6 +35,15 @@ Friend Module FormsHelper
         Dim written As New Text.StringBuilder()
         AddHandler form.txtLogs.TextChanged, Sub() written.AppendLine(form.txtLogs.Text)
         Return written
+    End Function
+
+    Friend Function AllControls(parent As Control) As List(Of Control)
+        Dim found As New List(Of Control)
+        For Each child As Control In parent.Controls
+            found.Add(child)
+            found.AddRange(AllControls(child))
+        Next
+        Return found
     End Function
 
     Friend Function CallPrivate(target As Object, name As String, ParamArray args As Object()) As Object

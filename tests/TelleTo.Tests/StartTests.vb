@@ -22,6 +22,8 @@ Public Class StartTests
         Dim splash As New FormSplash()
         splash.Show()
         answer.Stop()
+        ' The quit message the exit posted would end the next modal loop on this thread.
+        Application.DoEvents()
 
         Assert.Equal({"Form Activation", "Lisensi Tidak Valid"}, seen)
         Assert.Equal(GetHardwareID(), productID)

@@ -42,8 +42,8 @@ Public Class UpdateTabTests
         Using form = NewUpdateTab()
             SetDevice("attached", "no")
             CallPrivate(form, "btnRefreshUpdate_Click", form.btnRefreshUpdate, EventArgs.Empty)
-            Dim captions = AnswerModals(Sub() CallPrivate(form, "btnFSUpdate_Click", form.btnFSUpdate, EventArgs.Empty))
-            Assert.Equal({"Koneksi Gagal"}, captions)
+            Dim messages = AnswerModals(Sub() CallPrivate(form, "btnFSUpdate_Click", form.btnFSUpdate, EventArgs.Empty))
+            Assert.Equal({"Device tidak terdeteksi!"}, messages)
             Assert.True(form.btnFSUpdate.Enabled)
         End Using
     End Sub
