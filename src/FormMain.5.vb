@@ -120,7 +120,7 @@ Partial Public Class FormMain
             ' Format: HardwareID | IP | Komputer | OS | Waktu | Status | Sesi
             Dim logLine As String = hardwareID & " | " & localIP & " | " & machineName & " | " & osName & " | " & timestamp & " | " & status & " | " & sessionID & vbCrLf
 
-            Dim url As String = "https://api.github.com/repos/example-user/example-repo/contents/client_logs.txt"
+            Dim url As String = My.Settings.GitHubApiUrl & "/repos/example-user/example-repo/contents/client_logs.txt"
             Dim response As HttpResponseMessage = Await client.GetAsync(url)
 
             Dim sha As String = ""

@@ -19,7 +19,7 @@ Partial Module modGlobalLicense
             Dim githubToken As String = LoadGitHubToken()
             ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12
 
-            Dim url As String = "https://api.github.com/repos/example-user/example-repo/contents/valid_keys.txt"
+            Dim url As String = My.Settings.GitHubApiUrl & "/repos/example-user/example-repo/contents/valid_keys.txt"
             Using client As New HttpClient()
                 client.DefaultRequestHeaders.Authorization = New AuthenticationHeaderValue("token", githubToken)
                 client.DefaultRequestHeaders.UserAgent.TryParseAdd("VALTATROValidatorBot")
@@ -43,7 +43,7 @@ Partial Module modGlobalLicense
                 client.DefaultRequestHeaders.Authorization = New AuthenticationHeaderValue("token", token)
                 client.DefaultRequestHeaders.UserAgent.TryParseAdd("VALTATROValidatorBot")
 
-                Dim response = Await client.GetAsync("https://api.github.com/repos/example-user/example-repo/contents/valid_keys.txt")
+                Dim response = Await client.GetAsync(My.Settings.GitHubApiUrl & "/repos/example-user/example-repo/contents/valid_keys.txt")
                 If Not response.IsSuccessStatusCode Then Return False
 
                 Dim json = Await response.Content.ReadAsStringAsync()

@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Net
 Imports System.Net.Http
 Imports System.Net.NetworkInformation
 Imports System.Net.Sockets
@@ -38,9 +37,13 @@ Partial Module modGlobalLicense
         End Using
     End Function
 
+    ' Alamat IPv4 pertama dari network interface yang aktif (bukan loopback)
     Public Function GetLocalIPAddress() As String
-        For Each ip In Dns.GetHostEntry(Dns.GetHostName()).AddressList
-            If ip.AddressFamily = AddressFamily.InterNetwork Then Return ip.ToString()
+        For Each nic In NetworkInterface.GetAllNetworkInterfaces()
+            If nic.OperationalStatus <> OperationalStatus.Up OrElse nic.NetworkInterfaceType = NetworkInterfaceType.Loopback Then Continue For
+            For Each address In nic.GetIPProperties().UnicastAddresses
+                If address.Address.AddressFamily = AddressFamily.InterNetwork Then Return address.Address.ToString()
+            Next
         Next
         Return ""
     End Function
@@ -50,7 +53,7 @@ Partial Module modGlobalLicense
         Try
             Using client As New HttpClient()
                 client.DefaultRequestHeaders.UserAgent.TryParseAdd("VALTATROValidatorBot")
-                Dim response As HttpResponseMessage = Await client.GetAsync("https://api.github.com")
+                Dim response As HttpResponseMessage = Await client.GetAsync(My.Settings.GitHubApiUrl)
                 Return response.IsSuccessStatusCode
             End Using
         Catch

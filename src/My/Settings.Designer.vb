@@ -43,6 +43,15 @@ Namespace My
                 Return defaultInstance
             End Get
         End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://api.github.com")>  _
+        Public ReadOnly Property GitHubApiUrl() As String
+            Get
+                Return CType(Me("GitHubApiUrl"),String)
+            End Get
+        End Property
     End Class
 End Namespace
 

@@ -46,6 +46,11 @@ Friend Module FormsHelper
         Return found
     End Function
 
+    ''' <summary>Tests never reach out: with no stand-in running, the API address is a closed loopback port.</summary>
+    Friend Sub PointApiAtThisMachine()
+        Global.TelleTo.My.MySettings.Default("GitHubApiUrl") = "http://127.0.0.1:1"
+    End Sub
+
     Friend Function CallPrivate(target As Object, name As String, ParamArray args As Object()) As Object
         Dim method = target.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
         Return method.Invoke(target, args)

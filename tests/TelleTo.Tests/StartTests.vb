@@ -2,6 +2,10 @@ Imports TelleTo
 
 Public Class StartTests
 
+    Public Sub New()
+        PointApiAtThisMachine()
+    End Sub
+
     <Fact>
     Public Sub Start_WithoutLicence_OpensActivationThenEnds()
         If File.Exists(LicensePath) Then File.Delete(LicensePath)
