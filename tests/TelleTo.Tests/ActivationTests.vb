@@ -88,4 +88,39 @@ Public Class ActivationTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ProductId_IsFilledReadOnlyAndRefreshed()
+        Using form As New FormActivation()
+            form.Show()
+            Assert.Equal(GetHardwareID(), form.txtProductID.Text)
+            Assert.True(form.txtProductID.ReadOnly)
+            form.txtProductID.Text = ""
+            CallPrivate(form, "btnRefresh_Click", form.btnRefresh, EventArgs.Empty)
+            Assert.Equal(GetHardwareID(), form.txtProductID.Text)
+            form.Hide()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub InfoButton_ShowsTheContact()
+        Using form As New FormActivation()
+            Dim messages = AnswerModals(Sub() CallPrivate(form, "btnInfo_Click", form.btnInfo, EventArgs.Empty))
+            Assert.Equal({"For More Information Activation Please Contact t.me/example_helpdesk"}, messages)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ClosingMainWindow_SendsOfflineStatusAndEnds()
+        Using api As New GitHubStub()
+            Dim form = NewMainForm()
+            Assert.NotEqual(IntPtr.Zero, form.Handle)
+            form.Close()
+            ' The exit posted a quit message that would end the next modal loop on this thread.
+            Application.DoEvents()
+            Assert.True(form.IsDisposed)
+            Dim fields = api.Read("client_logs.txt").TrimEnd().Split({" | "}, StringSplitOptions.None)
+            Assert.Equal("OFFLINE", fields(5))
+        End Using
+    End Sub
+
 End Class
