@@ -43,6 +43,19 @@ Public Class AdnlTabTests
     End Sub
 
     <Fact>
+    Public Sub RebootButtons_LogSuccess()
+        Using form = NewAdnlTab()
+            Dim written = WatchLog(form)
+            CallPrivate(form, "btnRBAdnl_Click", form.btnRBAdnl, EventArgs.Empty)
+            CallPrivate(form, "btnRFAdnl_Click", form.btnRFAdnl, EventArgs.Empty)
+            CallPrivate(form, "btnRSAdnl_Click", form.btnRSAdnl, EventArgs.Empty)
+            Assert.Contains("Reboot Bootloader.....Success", written.ToString())
+            Assert.Contains("Reboot Recovery.....Success", written.ToString())
+            Assert.Contains("Reboot System.....Success", written.ToString())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Flash_WarnsWithNothingTickedElseFlashesAndSavesLog()
         Using form = NewAdnlTab()
             Dim started = DateTime.Now
