@@ -52,7 +52,7 @@ Partial Module modGlobalLicense
     Public Async Function CheckGitHubConnection() As Task(Of Boolean)
         Try
             Using client As New HttpClient()
-                client.DefaultRequestHeaders.UserAgent.TryParseAdd("VALTATROValidatorBot")
+                client.DefaultRequestHeaders.UserAgent.TryParseAdd("TelleTo")
                 Dim response As HttpResponseMessage = Await client.GetAsync(My.Settings.GitHubApiUrl)
                 Return response.IsSuccessStatusCode
             End Using
