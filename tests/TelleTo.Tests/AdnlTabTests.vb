@@ -45,13 +45,10 @@ Public Class AdnlTabTests
     <Fact>
     Public Sub RebootButtons_LogSuccess()
         Using form = NewAdnlTab()
-            Dim written = WatchLog(form)
-            CallPrivate(form, "btnRBAdnl_Click", form.btnRBAdnl, EventArgs.Empty)
-            CallPrivate(form, "btnRFAdnl_Click", form.btnRFAdnl, EventArgs.Empty)
-            CallPrivate(form, "btnRSAdnl_Click", form.btnRSAdnl, EventArgs.Empty)
-            Assert.Contains("Reboot Bootloader.....Success", written.ToString())
-            Assert.Contains("Reboot Recovery.....Success", written.ToString())
-            Assert.Contains("Reboot System.....Success", written.ToString())
+            Dim written = LogOfClicks(form, form.btnRBAdnl, form.btnRFAdnl, form.btnRSAdnl)
+            Assert.Contains("Reboot Bootloader.....Success", written)
+            Assert.Contains("Reboot Recovery.....Success", written)
+            Assert.Contains("Reboot System.....Success", written)
         End Using
     End Sub
 

@@ -18,12 +18,11 @@ Public Class FastbootTabTests
             Assert.Equal("CONNECTED", form.StatusFastboot.Text)
             Assert.Equal("LOCKED", form.UnlockedFastboot.Text)
 
-            Dim written = WatchLog(form)
-            CallPrivate(form, "btnUnlockFastboot_Click", form.btnUnlockFastboot, EventArgs.Empty)
-            Assert.Contains("Fastboot Oem Unlock.....Success", written.ToString())
-            Assert.Contains("Fastboot Flashing Unlock.....Success", written.ToString())
-            Assert.Contains("Fastboot Flashing Unlock Critical.....Success", written.ToString())
-            Assert.Contains("Fastboot Get Unlock Ability.....1", written.ToString())
+            Dim written = LogOfClicks(form, form.btnUnlockFastboot)
+            Assert.Contains("Fastboot Oem Unlock.....Success", written)
+            Assert.Contains("Fastboot Flashing Unlock.....Success", written)
+            Assert.Contains("Fastboot Flashing Unlock Critical.....Success", written)
+            Assert.Contains("Fastboot Get Unlock Ability.....1", written)
             Assert.Equal("UNLOCKED", form.UnlockedFastboot.Text)
         End Using
     End Sub
@@ -31,13 +30,10 @@ Public Class FastbootTabTests
     <Fact>
     Public Sub RebootButtons_LogSuccess()
         Using form = NewFastbootTab()
-            Dim written = WatchLog(form)
-            CallPrivate(form, "btnRBFastboot_Click", form.btnRBFastboot, EventArgs.Empty)
-            CallPrivate(form, "btnRFFastboot_Click", form.btnRFFastboot, EventArgs.Empty)
-            CallPrivate(form, "btnRSFastboot_Click", form.btnRSFastboot, EventArgs.Empty)
-            Assert.Contains("Reboot Bootloader.....Success", written.ToString())
-            Assert.Contains("Reboot Recovery.....Success", written.ToString())
-            Assert.Contains("Reboot System.....Success", written.ToString())
+            Dim written = LogOfClicks(form, form.btnRBFastboot, form.btnRFFastboot, form.btnRSFastboot)
+            Assert.Contains("Reboot Bootloader.....Success", written)
+            Assert.Contains("Reboot Recovery.....Success", written)
+            Assert.Contains("Reboot System.....Success", written)
         End Using
     End Sub
 

@@ -30,11 +30,17 @@ Friend Module FormsHelper
         Return messages
     End Function
 
-    ''' <summary>Everything the log box shows while the test runs, even text a later step replaces.</summary>
-    Friend Function WatchLog(form As FormMain) As Text.StringBuilder
+    ''' <summary>
+    ''' Runs each button's own Click handler in turn; returns everything the log box showed
+    ''' meanwhile, even text a later step replaced.
+    ''' </summary>
+    Friend Function LogOfClicks(form As FormMain, ParamArray buttons As Button()) As String
         Dim written As New Text.StringBuilder()
         AddHandler form.txtLogs.TextChanged, Sub() written.AppendLine(form.txtLogs.Text)
-        Return written
+        For Each button In buttons
+            CallPrivate(form, button.Name & "_Click", button, EventArgs.Empty)
+        Next
+        Return written.ToString()
     End Function
 
     Friend Function AllControls(parent As Control) As List(Of Control)

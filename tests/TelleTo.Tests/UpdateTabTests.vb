@@ -27,13 +27,10 @@ Public Class UpdateTabTests
     Public Sub RebootButtons_LogSuccess()
         Using form = NewUpdateTab()
             ' Each reboot ends with a scan that replaces the log, so the log is read as it is written.
-            Dim written = WatchLog(form)
-            CallPrivate(form, "btnRebootUpdate_Click", form.btnRebootUpdate, EventArgs.Empty)
-            CallPrivate(form, "btnRFUpdate_Click", form.btnRFUpdate, EventArgs.Empty)
-            CallPrivate(form, "btnRSUpdate_Click", form.btnRSUpdate, EventArgs.Empty)
-            Assert.Contains("Reboot Bootloader....Success", written.ToString())
-            Assert.Contains("Reboot Fastboot....Success", written.ToString())
-            Assert.Contains("Reboot System....Success", written.ToString())
+            Dim written = LogOfClicks(form, form.btnRebootUpdate, form.btnRFUpdate, form.btnRSUpdate)
+            Assert.Contains("Reboot Bootloader....Success", written)
+            Assert.Contains("Reboot Fastboot....Success", written)
+            Assert.Contains("Reboot System....Success", written)
         End Using
     End Sub
 
