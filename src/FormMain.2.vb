@@ -138,7 +138,7 @@ Partial Public Class FormMain
         If removeWatcher IsNot Nothing Then removeWatcher.Stop()
 
         ' Lakukan upload final dan pastikan selesai sebelum keluar
-        Dim uploadTask = UploadClientLogToGitHub("OFFLINE")
+        Dim uploadTask = Task.Run(Function() UploadClientLogToGitHub("OFFLINE"))
         ' Waits at most one second. Closing goes on even if the upload has not finished by then.
         uploadTask.Wait(1000)
 

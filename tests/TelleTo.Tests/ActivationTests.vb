@@ -115,11 +115,12 @@ Public Class ActivationTests
             Dim form = NewMainForm()
             Assert.NotEqual(IntPtr.Zero, form.Handle)
             form.Close()
+            ' Read before any message is pumped: the program never pumps again once it exits.
+            Dim fields = api.Read("client_logs.txt").TrimEnd().Split({" | "}, StringSplitOptions.None)
+            Assert.Equal("OFFLINE", fields(5))
             ' The exit posted a quit message that would end the next modal loop on this thread.
             Application.DoEvents()
             Assert.True(form.IsDisposed)
-            Dim fields = api.Read("client_logs.txt").TrimEnd().Split({" | "}, StringSplitOptions.None)
-            Assert.Equal("OFFLINE", fields(5))
         End Using
     End Sub
 
