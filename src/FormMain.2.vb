@@ -422,6 +422,7 @@ Partial Public Class FormMain
         btnFSUpdate.Enabled = False
 
         txtLogs.Clear()
+        logBuilder.Clear()
 
         Dim logDir = Path.Combine(Application.StartupPath, "Log")
         If Not Directory.Exists(logDir) Then

@@ -425,6 +425,7 @@ Partial Public Class FormMain
         End If
 
         btnInstallApk.Enabled = False
+        logBuilder.Clear()
         stopwatch = Stopwatch.StartNew()
         bwInstallApk.RunWorkerAsync()
     End Sub

@@ -95,6 +95,31 @@ Public Class ApkTabTests
         End Using
     End Sub
 
+    Private Shared Sub FlashFirstUpdateRow(form As FormMain)
+        CallPrivate(form, "btnRefreshUpdate_Click", form.btnRefreshUpdate, EventArgs.Empty)
+        form.DataGridView1.Rows(0).Cells("colCheck").Value = True
+        CallPrivate(form, "btnFSUpdate_Click", form.btnFSUpdate, EventArgs.Empty)
+        Assert.True(PumpUntil(Function() form.btnFSUpdate.Enabled, 60000))
+    End Sub
+
+    <Fact>
+    Public Sub InstallAndFlashLogs_HoldOnlyTheirOwnRun()
+        UseFirmware("update", "boot.img")
+        Dim started = DateTime.Now
+        Using form = NewApkTab()
+            FlashFirstUpdateRow(form)
+            form.DataGridView4.Rows(0).Cells("colCheck").Value = True
+            CallPrivate(form, "btnInstallApk_Click", form.btnInstallApk, EventArgs.Empty)
+            Assert.True(PumpUntil(Function() form.btnInstallApk.Enabled, 60000))
+            Dim installed = File.ReadAllLines(Assert.Single(NewLogs("log-apk-", started)))
+            Assert.Equal({"SUCCESS: " & CStr(form.DataGridView4.Rows(0).Cells("colName").Value)}, installed)
+
+            FlashFirstUpdateRow(form)
+            Dim flashed = NewLogs("log-update-", started).OrderBy(Function(f) File.GetLastWriteTime(f)).Last()
+            Assert.DoesNotContain("SUCCESS:", File.ReadAllText(flashed))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub ModeToggle_SwitchesAdbBetweenUsbAndWifi()
         Using form = NewApkTab()
