@@ -95,13 +95,6 @@ Public Class ApkTabTests
         End Using
     End Sub
 
-    Private Shared Sub FlashFirstUpdateRow(form As FormMain)
-        CallPrivate(form, "btnRefreshUpdate_Click", form.btnRefreshUpdate, EventArgs.Empty)
-        form.DataGridView1.Rows(0).Cells("colCheck").Value = True
-        CallPrivate(form, "btnFSUpdate_Click", form.btnFSUpdate, EventArgs.Empty)
-        Assert.True(PumpUntil(Function() form.btnFSUpdate.Enabled, 60000))
-    End Sub
-
     <Fact>
     Public Sub InstallAndFlashLogs_HoldOnlyTheirOwnRun()
         UseFirmware("update", "boot.img")

@@ -73,6 +73,14 @@ Friend Module FormsHelper
         Return True
     End Function
 
+    ''' <summary>Refreshes the Update tab, ticks its first row and runs the flash to its end.</summary>
+    Friend Sub FlashFirstUpdateRow(form As FormMain)
+        CallPrivate(form, "btnRefreshUpdate_Click", form.btnRefreshUpdate, EventArgs.Empty)
+        form.DataGridView1.Rows(0).Cells("colCheck").Value = True
+        CallPrivate(form, "btnFSUpdate_Click", form.btnFSUpdate, EventArgs.Empty)
+        Assert.True(PumpUntil(Function() form.btnFSUpdate.Enabled, 60000))
+    End Sub
+
     ''' <summary>
     ''' A FormMain set up as FormMain_Load sets it up after the licence check (the USB watcher
     ''' aside, which WMI cannot start here).

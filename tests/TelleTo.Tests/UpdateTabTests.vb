@@ -49,14 +49,10 @@ Public Class UpdateTabTests
     Public Sub Flash_WritesTickedRowsWithEraseAndEnvAndSavesLog()
         Using form = NewUpdateTab()
             Dim started = DateTime.Now
-            CallPrivate(form, "btnRefreshUpdate_Click", form.btnRefreshUpdate, EventArgs.Empty)
             form.chkEraseData.Checked = True
             form.chkEnvPreset.Checked = True
+            FlashFirstUpdateRow(form)
             Dim rows = form.DataGridView1.Rows.Cast(Of DataGridViewRow)().ToList()
-            rows(0).Cells("colCheck").Value = True
-
-            CallPrivate(form, "btnFSUpdate_Click", form.btnFSUpdate, EventArgs.Empty)
-            Assert.True(PumpUntil(Function() form.btnFSUpdate.Enabled, 60000))
 
             Assert.Equal(100, CInt(rows(0).Cells("colProgress").Value))
             Assert.EndsWith("s", CStr(rows(0).Cells("colEst").Value))
