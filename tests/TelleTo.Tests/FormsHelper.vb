@@ -88,6 +88,10 @@ Friend Module FormsHelper
     Friend Function NewMainForm() As FormMain
         ' As Application.Run does, so the workers report back on this thread.
         Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+        ' The tests share the Log folder beside the host: each form starts with it empty, so a test reads
+        ' only the log files its own run wrote.
+        Dim logDir = Path.Combine(Application.StartupPath, "Log")
+        If Directory.Exists(logDir) Then Directory.Delete(logDir, True)
         Dim form As New FormMain()
         form.CreateControl()
         CallPrivate(form, "SetupDataGridViewColumns", form.DataGridView1)
