@@ -60,13 +60,16 @@ Public Class FastbootHelper
                 .UseShellExecute = False,
                 .CreateNoWindow = True
             }
-            Dim proc As Process = Process.Start(psi)
-            ' All stdout comes before all stderr, so the two streams are not interleaved in time
-            ' order.
-            Dim output As String = proc.StandardOutput.ReadToEnd() & proc.StandardError.ReadToEnd()
-            ' Blocks the calling thread until the tool exits, so long flashes freeze a UI caller.
-            proc.WaitForExit()
-            Return output.Trim()
+            Using proc As Process = Process.Start(psi)
+                ' stderr is read while stdout is, so a tool that fills one pipe does not block. All
+                ' stdout comes before all stderr, so the two streams are not interleaved in time
+                ' order.
+                Dim errorText = proc.StandardError.ReadToEndAsync()
+                Dim output As String = proc.StandardOutput.ReadToEnd() & errorText.Result
+                ' Blocks the calling thread until the tool exits, so long flashes freeze a UI caller.
+                proc.WaitForExit()
+                Return output.Trim()
+            End Using
         Catch ex As Exception
             Return "Error: " & ex.Message
         End Try
@@ -82,11 +85,13 @@ Public Class FastbootHelper
                 .UseShellExecute = False,
                 .CreateNoWindow = True
             }
-            Dim proc As Process = Process.Start(psi)
-            Dim output As String = proc.StandardOutput.ReadToEnd() & proc.StandardError.ReadToEnd()
-            proc.WaitForExit()
-            exitCode = proc.ExitCode
-            Return output.Trim()
+            Using proc As Process = Process.Start(psi)
+                Dim errorText = proc.StandardError.ReadToEndAsync()
+                Dim output As String = proc.StandardOutput.ReadToEnd() & errorText.Result
+                proc.WaitForExit()
+                exitCode = proc.ExitCode
+                Return output.Trim()
+            End Using
         Catch ex As Exception
             ' -1 is reported when the process could not be started or read.
             exitCode = -1

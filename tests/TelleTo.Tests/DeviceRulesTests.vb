@@ -32,6 +32,21 @@ Public Class DeviceRulesTests
     End Sub
 
     <Fact>
+    Public Sub VerboseTool_IsReadToItsEnd()
+        ' ls writes a line to stderr for each of 300 missing files, more than a pipe holds, while its
+        ' stdout is still open.
+        Directory.CreateDirectory(BinariesPath)
+        File.Copy("/bin/ls", Path.Combine(BinariesPath, "ls"), True)
+        Dim missing = String.Join(" ", Enumerable.Range(1, 300).Select(Function(i) i & New String("x"c, 300)))
+        For Each args In {New Object() {"ls", missing}, New Object() {"ls", missing, 0}}
+            Dim run = GetType(FastbootHelper).GetMethod(If(args.Length = 2, "RunProcess", "RunProcessWithExitCode"), BindingFlags.NonPublic Or BindingFlags.Static)
+            Dim output = Task.Run(Function() CStr(run.Invoke(Nothing, args)))
+            Assert.True(output.Wait(20000))
+            Assert.Contains("300" & New String("x"c, 300), output.Result)
+        Next
+    End Sub
+
+    <Fact>
     Public Sub GetValueAfterColon_SplitsOnTheFirstColon()
         Using form As New FormMain()
             Assert.Equal("yes", CallPrivate(form, "GetValueAfterColon", "(bootloader) unlocked: yes"))
