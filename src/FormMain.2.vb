@@ -543,8 +543,8 @@ Partial Public Class FormMain
             ' EXIT CODE 0 tapi output tidak meyakinkan
             Dim isExitZero As Boolean = (exitCode = 0)
 
-            ' Gabungan syarat, cukup salah satu dari dua: format OK atau exitCode 0
-            If isExitZero Or isOkFormat Then
+            ' Gabungan syarat, keduanya harus terpenuhi: format OK dan exitCode 0
+            If isExitZero And isOkFormat Then
                 suksesCount += 1
                 UpdateProgressUI(row, 100, Color.LightGreen, $"{durasi}s")
                 AppendLogColoredThreadSafe($"Update Partition {partitionName}", "Success", Color.Lime)

@@ -396,11 +396,12 @@ Partial Public Class FormMain
 
                 ' DETEKSI STATUS
                 Dim lowerResult As String = resultUnlock.ToLower()
-                ' Or evaluates every condition, and any one match counts as success. An exit code
-                ' of 0 alone is enough, and "ok" also matches "okay" or any word containing "ok".
-                Dim isSuccess As Boolean = lowerResult.Contains("finished") Or lowerResult.Contains("writing") Or
+                ' Any one of the words counts, and "ok" also matches "okay" or any word containing
+                ' "ok"; the exit code must be 0 as well, since a failed write still prints its
+                ' sending and writing lines.
+                Dim isSuccess As Boolean = (lowerResult.Contains("finished") Or lowerResult.Contains("writing") Or
                                lowerResult.Contains("sending") Or lowerResult.Contains("okay") Or
-                               lowerResult.Contains("ok") Or exitCode = 0
+                               lowerResult.Contains("ok")) And exitCode = 0
 
                 If isSuccess Then
                     ' The success count covers flashed partitions only.

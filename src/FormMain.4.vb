@@ -48,8 +48,8 @@ Partial Public Class FormMain
 
             ' Validasi berdasarkan output dan exit code
             Dim outputLower As String = output.ToLower()
-            ' The row counts as flashed if any of these words appears in the lowercased output,
-            ' even when the exit code is not 0.
+            ' The row counts as flashed if any of these words appears in the lowercased output
+            ' and the exit code is 0: a failed write still prints its sending and writing lines.
             Dim flashSuccess As Boolean =
             outputLower.Contains("finished") Or
             outputLower.Contains("writing") Or
@@ -61,7 +61,7 @@ Partial Public Class FormMain
 
             ' Each success raises suksesCountAdnl, and RunWorkerCompleted uses that count to
             ' report the whole batch as Done or Failed.
-            If exitSuccess Or flashSuccess Then
+            If exitSuccess And flashSuccess Then
                 suksesCountAdnl += 1
                 UpdateRowProgressSafe(row, 100, Color.LightGreen, estTimeStr & "s")
                 AppendLogThreadSafe("Flash Partisi " & partition & ".....", "Success", Color.Lime)

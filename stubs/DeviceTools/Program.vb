@@ -22,7 +22,7 @@ Module Program
         "serial=TT2025A0001", "product=p281", "attached=yes", "unlocked=no", "secure=yes",
         "version-bootloader=01.01.250101", "current-slot=a", "ro.product.model=TT Box",
         "ro.product.brand=TelleTo", "ro.build.version.release=11", "ro.product.product.manufacturer=TelleTo",
-        "ro.product.build.version.sdk=30", "adb-address="}
+        "ro.product.build.version.sdk=30", "adb-address=", "partitions=boot,system,vendor,super,bootloader"}
 
     Private state As Dictionary(Of String, String)
 
@@ -221,12 +221,16 @@ Module Program
         End Using
     End Function
 
-    ' Sends an image file to a partition of the attached box.
+    ' Sends an image file to a partition of the attached box. The box writes only to the partitions
+    ' it has (a slot suffix _a or _b aside): any other is sent, then refused, as a device does.
     Private Function WriteImage(partition As String, file As String) As Integer
         If Not Attached Then Return Fail("no devices found")
         If Not IO.File.Exists(file) Then Return Fail("cannot load image for " & partition)
         Dim size As Long = New FileInfo(file).Length
-        Return Say($"Sending '{partition}' ({size} bytes) OKAY", $"Writing '{partition}' OKAY", "Finished.")
+        Console.WriteLine($"Sending '{partition}' ({size} bytes) OKAY")
+        Dim name = If(partition.EndsWith("_a") OrElse partition.EndsWith("_b"), partition.Substring(0, partition.Length - 2), partition)
+        If Not Value("partitions").Split(","c).Contains(name) Then Return Fail($"Writing '{partition}' FAILED (remote: 'partition not found')")
+        Return Say($"Writing '{partition}' OKAY", "Finished.")
     End Function
 
 End Module

@@ -4,7 +4,7 @@ Public Class AdnlTabTests
 
     Private Function NewAdnlTab() As FormMain
         UseNewDevice()
-        UseFirmware("adnl", "boot.img", "super.img", "bootloader.img")
+        UseFirmware("adnl", "boot.img", "super.img", "bootloader.img", "tidakada.img")
         Dim form = NewMainForm()
         form.TabControl1.SelectedTab = form.TabPage3
         Return form
@@ -27,10 +27,10 @@ Public Class AdnlTabTests
             Next
             Assert.Equal("LOCKED", form.UnlockedAdnl.Text)
             Assert.False(form.togSlot.Checked)
-            Assert.Equal({"boot_b", "bootloader", "super"}, Partitions(form))
+            Assert.Equal({"boot_b", "bootloader", "super", "tidakada_b"}, Partitions(form))
 
             form.togSlot.Checked = True
-            Assert.Equal({"boot_a", "bootloader", "super"}, Partitions(form))
+            Assert.Equal({"boot_a", "bootloader", "super", "tidakada_a"}, Partitions(form))
         End Using
     End Sub
 
@@ -61,13 +61,18 @@ Public Class AdnlTabTests
             Assert.Equal({"Belum ada file yang dichecklist untuk diflash."}, messages)
 
             Dim boot = form.DataGridView3.Rows.Cast(Of DataGridViewRow)().Single(Function(r) CStr(r.Cells("colName").Value) = "boot.img")
+            Dim missing = form.DataGridView3.Rows.Cast(Of DataGridViewRow)().Single(Function(r) CStr(r.Cells("colName").Value) = "tidakada.img")
             boot.Cells("colCheck").Value = True
+            missing.Cells("colCheck").Value = True
             CallPrivate(form, "btnFSAdnl_Click", form.btnFSAdnl, EventArgs.Empty)
             Assert.True(PumpUntil(Function() form.btnFSAdnl.Enabled, 60000))
 
             Assert.Equal(100, CInt(boot.Cells("colProgress").Value))
+            Assert.Equal({"FAILED", "Red"}, {CStr(missing.Cells("colEst").Value), missing.Cells("colProgress").Style.BackColor.Name})
             Assert.Contains("Proses Flashing.....Done", form.txtLogs.Text)
-            Assert.Contains($"Flash Partition {boot.Cells("colPartition").Value}.....Success", File.ReadAllText(Assert.Single(NewLogs("log-adnl-", started))))
+            Dim log = File.ReadAllText(Assert.Single(NewLogs("log-adnl-", started)))
+            Assert.Contains($"Flash Partition {boot.Cells("colPartition").Value}.....Success", log)
+            Assert.Contains($"Flash Partition {missing.Cells("colPartition").Value}.....Failed", log)
         End Using
     End Sub
 

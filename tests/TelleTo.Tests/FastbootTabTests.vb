@@ -4,7 +4,7 @@ Public Class FastbootTabTests
 
     Private Function NewFastbootTab() As FormMain
         UseNewDevice()
-        UseFirmware("fastboot", "boot.img", "vendor.img")
+        UseFirmware("fastboot", "boot.img", "vendor.img", "tidakada.img")
         Dim form = NewMainForm()
         form.TabControl1.SelectedTab = form.TabPage2
         Return form
@@ -44,9 +44,11 @@ Public Class FastbootTabTests
             CallPrivate(form, "FastbootConnection")
             form.chkEraseDataFastboot.Checked = True
             Dim rows = form.DataGridView2.Rows.Cast(Of DataGridViewRow)().OrderBy(Function(r) CStr(r.Cells("colName").Value)).ToList()
-            rows(0).Cells("colCheck").Value = True
-            rows(1).Cells("colCheck").Value = True
-            File.Delete(CStr(rows(1).Cells("colPath").Value))
+            ' boot flashes, the box has no partition tidakada, vendor's file is gone.
+            For Each row In rows
+                row.Cells("colCheck").Value = True
+            Next
+            File.Delete(CStr(rows(2).Cells("colPath").Value))
 
             CallPrivate(form, "btnFSFastboot_Click", form.btnFSFastboot, EventArgs.Empty)
             Assert.True(PumpUntil(Function() form.btnFSFastboot.Enabled, 60000))
@@ -56,9 +58,11 @@ Public Class FastbootTabTests
             Assert.Contains("Erase Metadata.....Success", form.txtLogs.Text)
             Assert.Contains("Flash Partisi boot.....Success", form.txtLogs.Text)
             Assert.Equal(100, CInt(rows(0).Cells("colProgress").Value))
-            Assert.Equal("File Tidak Ada", CStr(rows(1).Cells("colEst").Value))
-            Assert.Equal(Color.Orange, rows(1).Cells("colProgress").Style.BackColor)
-            Assert.Single(NewLogs("log-fastboot-", started))
+            Assert.Contains("Flash Partisi tidakada.....Failed", form.txtLogs.Text)
+            Assert.Equal({"Failed", "Red"}, {CStr(rows(1).Cells("colEst").Value), rows(1).Cells("colProgress").Style.BackColor.Name})
+            Assert.Equal("File Tidak Ada", CStr(rows(2).Cells("colEst").Value))
+            Assert.Equal(Color.Orange, rows(2).Cells("colProgress").Style.BackColor)
+            Assert.Contains("Flash Partition tidakada.....Failed", File.ReadAllText(Assert.Single(NewLogs("log-fastboot-", started))))
         End Using
     End Sub
 

@@ -51,12 +51,20 @@ Public Class UpdateTabTests
             Dim started = DateTime.Now
             form.chkEraseData.Checked = True
             form.chkEnvPreset.Checked = True
-            FlashFirstUpdateRow(form)
-            Dim rows = form.DataGridView1.Rows.Cast(Of DataGridViewRow)().ToList()
+            ' The box has no partition tidakada: its image is sent, then refused.
+            File.WriteAllBytes(Path.Combine("Firmware\update", "box1", "tidakada.img"), New Byte(2047) {})
+            CallPrivate(form, "btnRefreshUpdate_Click", form.btnRefreshUpdate, EventArgs.Empty)
+            Dim rows = form.DataGridView1.Rows.Cast(Of DataGridViewRow)().OrderBy(Function(r) CStr(r.Cells("colName").Value)).ToList()
+            rows(0).Cells("colCheck").Value = True
+            rows(2).Cells("colCheck").Value = True
+            CallPrivate(form, "btnFSUpdate_Click", form.btnFSUpdate, EventArgs.Empty)
+            Assert.True(PumpUntil(Function() form.btnFSUpdate.Enabled, 60000))
 
             Assert.Equal(100, CInt(rows(0).Cells("colProgress").Value))
             Assert.EndsWith("s", CStr(rows(0).Cells("colEst").Value))
             Assert.Equal(0, CInt(rows(1).Cells("colProgress").Value))
+            Assert.Equal({"Failed", "Red"}, {CStr(rows(2).Cells("colEst").Value), rows(2).Cells("colProgress").Style.BackColor.Name})
+            Assert.Contains("Update Partition tidakada.....Failed", form.txtLogs.Text)
             Assert.Contains("Erase Cache.....Success", form.txtLogs.Text)
             Assert.Contains("Save Env.....Success", form.txtLogs.Text)
             Assert.Contains("Proses Flashing.....Done", form.txtLogs.Text)
