@@ -589,10 +589,14 @@ Partial Public Class FormMain
 
     ''' <summary>
     ''' Runs back on the UI thread, so txtLogs is used directly here. The run is reported "Done" if
-    ''' at least one partition flashed. Erase and env results do not affect this.
+    ''' at least one partition flashed, and "Failed" with the error if DoWork threw. Erase and env
+    ''' results do not affect this.
     ''' </summary>
     Private Sub bwUpdate_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bwUpdate.RunWorkerCompleted
-        If suksesCount > 0 Then
+        If e.Error IsNot Nothing Then
+            AppendLogColored("Proses Flashing", "Failed: " & e.Error.Message, Color.Red)
+            logBuilder.AppendLine("Proses Flashing.....Failed: " & e.Error.Message)
+        ElseIf suksesCount > 0 Then
             AppendLogColored("Proses Flashing", "Done", Color.Aqua)
             logBuilder.AppendLine("Proses Flashing.....Done")
         Else

@@ -422,8 +422,11 @@ Partial Public Class FormMain
 
     Private Sub bwFastboot_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles bwFastboot.RunWorkerCompleted
         ' The run is reported as Done when at least one partition succeeded, even if others failed
-        ' or were skipped. The erase steps are not counted.
-        If suksesCountFbt > 0 Then
+        ' or were skipped. The erase steps are not counted. A worker that threw reports its error.
+        If e.Error IsNot Nothing Then
+            AppendLogColored("Proses Flashing", "Failed: " & e.Error.Message, Drawing.Color.Red)
+            logBuilderFbt.AppendLine("Proses Flashing....." & "Failed: " & e.Error.Message)
+        ElseIf suksesCountFbt > 0 Then
             AppendLogColored("Proses Flashing", "Done", Drawing.Color.Aqua)
             logBuilderFbt.AppendLine("Proses Flashing....." & "Done")
         Else

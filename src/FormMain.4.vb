@@ -80,10 +80,14 @@ Partial Public Class FormMain
     ''' <summary>
     ''' Runs on the UI thread after DoWork returns. The batch is reported Done when at least one
     ''' partition succeeded, even if others failed. logPathAdnl and logBuilderAdnl must be set
-    ''' before the worker starts, and WriteAllText overwrites any file already at that path.
+    ''' before the worker starts, and WriteAllText overwrites any file already at that path. If
+    ''' DoWork threw, the batch is reported Failed with the error.
     ''' </summary>
     Private Sub bwAdnl_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bwAdnl.RunWorkerCompleted
-        If suksesCountAdnl > 0 Then
+        If e.Error IsNot Nothing Then
+            AppendLogColored("Proses Flashing", "Failed: " & e.Error.Message, Color.Red)
+            logBuilderAdnl.AppendLine("Proses Flashing.....Failed: " & e.Error.Message)
+        ElseIf suksesCountAdnl > 0 Then
             AppendLogColored("Proses Flashing", "Done", Color.Aqua)
             logBuilderAdnl.AppendLine("Proses Flashing.....Done")
         Else
