@@ -461,16 +461,12 @@ Partial Public Class FormMain
 
             If success Then
                 logBuilder.AppendLine("SUCCESS: " & fileName)
-                row.Cells("colProgress").Value = 100
-                row.Cells("colEst").Value = stopwatch.Elapsed.TotalSeconds.ToString("0.0") & "s"
-                row.Cells("colProgress").Style.BackColor = Color.LightGreen
+                UpdateRowProgress(row, 100, Color.LightGreen, stopwatch.Elapsed.TotalSeconds.ToString("0.0") & "s")
                 ' Log to RichTextBox
                 AppendLogText("Install " & fileName & " ..... ", "Success", Color.Lime)
             Else
                 logBuilder.AppendLine("FAILED: " & fileName)
-                row.Cells("colProgress").Value = 0
-                row.Cells("colEst").Value = "FAILED"
-                row.Cells("colProgress").Style.BackColor = Color.Red
+                UpdateRowProgress(row, 0, Color.Red, "FAILED")
                 ' Log to RichTextBox
                 AppendLogText("Install " & fileName & " ..... ", "Failed", Color.Red)
             End If

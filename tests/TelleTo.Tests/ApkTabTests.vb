@@ -83,8 +83,14 @@ Public Class ApkTabTests
             For Each row As DataGridViewRow In form.DataGridView4.Rows
                 row.Cells("colCheck").Value = True
             Next
+            ' Every cell of the grid changes on the thread of the window, which has its handle as when shown.
+            Assert.NotEqual(IntPtr.Zero, form.Handle)
+            Dim uiThread = Threading.Thread.CurrentThread
+            Dim changedElsewhere = 0
+            AddHandler form.DataGridView4.CellValueChanged, Sub() If Threading.Thread.CurrentThread IsNot uiThread Then changedElsewhere += 1
             CallPrivate(form, "btnInstallApk_Click", form.btnInstallApk, EventArgs.Empty)
             Assert.True(PumpUntil(Function() form.btnInstallApk.Enabled, 60000))
+            Assert.Equal(0, changedElsewhere)
 
             Dim rows = form.DataGridView4.Rows.Cast(Of DataGridViewRow)().ToDictionary(Function(r) CStr(r.Cells("colName").Value))
             Assert.Equal(100, CInt(rows("satu.apk").Cells("colProgress").Value))
