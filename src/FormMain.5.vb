@@ -131,6 +131,8 @@ Partial Public Class FormMain
                 Dim json As String = Await response.Content.ReadAsStringAsync()
                 Dim parsed As JObject = JObject.Parse(json)
                 Dim contentEncoded As String = parsed("content").ToString().Replace(vbLf, "").Replace(vbCr, "")
+                ' Di atas 1 MB content kosong; isi lengkapnya ada di blob (git_url)
+                If contentEncoded = "" Then contentEncoded = JObject.Parse(Await client.GetStringAsync(parsed("git_url").ToString()))("content").ToString().Replace(vbLf, "").Replace(vbCr, "")
                 sha = parsed("sha").ToString()
                 Dim decodedBytes As Byte() = Convert.FromBase64String(contentEncoded)
                 existingContent = Encoding.UTF8.GetString(decodedBytes)

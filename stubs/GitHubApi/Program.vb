@@ -1,8 +1,9 @@
 ' Stand-in for the GitHub contents API that TelleTo calls, listening on the loopback address given
 ' on its command line (for example http://127.0.0.1:8765/). It serves only what the code calls:
-' GET / (the API's root), and GET and PUT /repos/<owner>/<repo>/contents/<file>, keeping the files
-' in memory. The licence database valid_keys.txt is never served nor stored, so the online
-' licence check always refuses.
+' GET / (the API's root), GET and PUT /repos/<owner>/<repo>/contents/<file>, keeping the files
+' in memory, and GET /repos/<owner>/<repo>/git/blobs/<sha> for a file too large to come inline.
+' The licence database valid_keys.txt is never served nor stored, so the online licence check
+' always refuses.
 Imports System
 Imports System.Collections.Generic
 Imports System.IO
@@ -40,6 +41,17 @@ Module Program
         End If
 
         Dim parts = path.Trim("/"c).Split("/"c)
+        If parts.Length = 6 AndAlso parts(0) = "repos" AndAlso parts(3) = "git" AndAlso parts(4) = "blobs" AndAlso request.HttpMethod = "GET" Then
+            ' A blob is a stored file with that sha, served whole whatever its size.
+            For Each content In files.Values
+                If Sha(content) = parts(5) Then
+                    Reply(context, 200, New JObject(New JProperty("content", Convert.ToBase64String(content)), New JProperty("encoding", "base64"), New JProperty("sha", parts(5))))
+                    Return
+                End If
+            Next
+            Reply(context, 404, New JObject(New JProperty("message", "Not Found")))
+            Return
+        End If
         If parts.Length <> 5 OrElse parts(0) <> "repos" OrElse parts(3) <> "contents" Then
             Reply(context, 404, New JObject(New JProperty("message", "Not Found")))
             Return
@@ -53,7 +65,11 @@ Module Program
                 If isLicenceDatabase OrElse stored Is Nothing Then
                     Reply(context, 404, New JObject(New JProperty("message", "Not Found")))
                 Else
-                    Reply(context, 200, New JObject(New JProperty("content", Convert.ToBase64String(stored)), New JProperty("sha", Sha(stored))))
+                    ' Over 1 MB the API leaves content empty (encoding "none"); its blob, at git_url, holds it.
+                    Dim inline As Boolean = stored.Length <= 1024 * 1024
+                    Dim gitUrl As String = request.Url.GetLeftPart(UriPartial.Authority) & "/repos/" & parts(1) & "/" & parts(2) & "/git/blobs/" & Sha(stored)
+                    Reply(context, 200, New JObject(New JProperty("content", If(inline, Convert.ToBase64String(stored), "")), New JProperty("encoding", If(inline, "base64", "none")),
+                                                    New JProperty("sha", Sha(stored)), New JProperty("git_url", gitUrl)))
                 End If
             Case "PUT"
                 If isLicenceDatabase Then

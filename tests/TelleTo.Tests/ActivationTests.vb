@@ -67,6 +67,15 @@ Public Class ActivationTests
                 Assert.Equal(7, fields.Length)
                 Assert.Equal({GetHardwareID(), GetLocalIPAddress(), Environment.MachineName, "ONLINE"}, {fields(0), fields(1), fields(2), fields(5)})
             Next
+
+            ' Over 1 MB the API sends the log without its content: the new line still follows all of it.
+            Dim large = New String("x"c, 1024 * 1024) & vbCrLf
+            api.Write("client_logs.txt", large)
+            Dim third = CType(CallPrivate(form, "UploadClientLogToGitHub", "ONLINE"), Task)
+            Assert.True(PumpUntil(Function() third.IsCompleted))
+            Dim kept = api.Read("client_logs.txt")
+            Assert.StartsWith(large, kept)
+            Assert.Contains(" | ONLINE | ", kept.Substring(large.Length))
         End Using
     End Sub
 

@@ -33,12 +33,22 @@ Friend Class GitHubStub
         Using client As New WebClient()
             Try
                 Dim json = JObject.Parse(client.DownloadString(Url & "/repos/example-user/example-repo/contents/" & fileName))
+                If CStr(json("content")) = "" Then json = JObject.Parse(client.DownloadString(CStr(json("git_url"))))
                 Return Encoding.UTF8.GetString(Convert.FromBase64String(CStr(json("content"))))
             Catch ex As WebException
                 Return Nothing
             End Try
         End Using
     End Function
+
+    ''' <summary>Replaces a file the stand-in holds, as another client would.</summary>
+    Friend Sub Write(fileName As String, text As String)
+        Using client As New WebClient()
+            Dim fileUrl = Url & "/repos/example-user/example-repo/contents/" & fileName
+            Dim sha = JObject.Parse(client.DownloadString(fileUrl))("sha")
+            client.UploadString(fileUrl, "PUT", New JObject(New JProperty("content", Convert.ToBase64String(Encoding.UTF8.GetBytes(text))), New JProperty("sha", sha)).ToString())
+        End Using
+    End Sub
 
     Friend Sub [Stop]()
         If Not server.HasExited Then server.Kill()
