@@ -199,9 +199,8 @@ Partial Public Class FormMain
 
         ' 4. fastboot flashing get_unlock_ability
         Dim getUnlockAbility As String = FastbootHelper.RunFastbootCommand("flashing get_unlock_ability")
-        ' The check passes if the character "1" appears anywhere in the output, not only as the
-        ' reported value.
-        If getUnlockAbility.ToLower().Contains("1") Then
+        ' The check passes only if the reported value is 1, as in "(bootloader) get_unlock_ability: 1".
+        If getUnlockAbility.ToLower().Contains("get_unlock_ability: 1") Then
             AppendLogColored("Fastboot Get Unlock Ability", "1", Drawing.Color.Lime)
         Else
             AppendLogColored("Fastboot Get Unlock Ability", "0", Drawing.Color.Red)

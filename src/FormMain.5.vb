@@ -192,7 +192,7 @@ Partial Public Class FormMain
             Await Task.Delay(1000)
 
             Dim result As String = FastbootHelper.RunAdbCommand("devices")
-            If result.Contains(ipInput) AndAlso result.Contains("device") AndAlso Not result.Contains("unauthorized") Then
+            If result.Contains(ipInput) AndAlso result.Contains(vbTab & "device") AndAlso Not result.Contains("unauthorized") Then
                 lblStatus.Text = "CONNECTED"
                 lblStatus.ForeColor = Color.Lime
                 txtLogs.AppendText("Device berhasil terhubung." & Environment.NewLine)
