@@ -18,15 +18,17 @@ Public Class DataGridViewProgressColumn
     Public Class DataGridViewProgressCell
         Inherits DataGridViewImageCell
 
+        Private Shared ReadOnly Blank As New Bitmap(1, 1)
+
         Public Sub New()
             MyBase.New()
             ValueType = GetType(Integer)
         End Sub
 
         Protected Overrides Function GetFormattedValue(ByVal value As Object, ByVal rowIndex As Integer, ByRef cellStyle As DataGridViewCellStyle, ByVal valueTypeConverter As TypeConverter, ByVal formattedValueTypeConverter As TypeConverter, ByVal context As DataGridViewDataErrorContexts) As Object
-            ' Returns a fresh blank 1x1 bitmap so the image cell draws nothing visible. Without
+            ' Returns one shared blank 1x1 bitmap so the image cell draws nothing visible. Without
             ' it, an unset value would show the default error image under the bar.
-            Return New Bitmap(1, 1)
+            Return Blank
         End Function
 
         ' Override the default cell Paint operation and draw a progress bar with value as percentage
@@ -53,9 +55,10 @@ Public Class DataGridViewProgressColumn
             Dim progressText As String = progressVal.ToString & "%"
             ' Centring both ways inside cellBounds keeps the label in the middle at any row
             ' height.
-            Dim formatter As StringFormat = New StringFormat()
-            formatter.Alignment = StringAlignment.Center
-            formatter.LineAlignment = StringAlignment.Center
-            graphics.DrawString(progressText, cellStyle.Font, System.Drawing.Brushes.Black, cellBounds, formatter)
+            Using formatter As StringFormat = New StringFormat()
+                formatter.Alignment = StringAlignment.Center
+                formatter.LineAlignment = StringAlignment.Center
+                graphics.DrawString(progressText, cellStyle.Font, System.Drawing.Brushes.Black, cellBounds, formatter)
+            End Using
         End Sub
     End Class

@@ -234,20 +234,22 @@ Partial Public Class FormMain
         Dim aaptPath As String = Path.Combine(Application.StartupPath, "Binaries", "aapt.exe")
         Dim result As New StringBuilder()
         Try
-            Dim proc As New Process()
-            proc.StartInfo.FileName = aaptPath
-            proc.StartInfo.Arguments = "dump badging """ & apkPath & """"
-            proc.StartInfo.RedirectStandardOutput = True
-            proc.StartInfo.RedirectStandardError = True
-            proc.StartInfo.UseShellExecute = False
-            proc.StartInfo.CreateNoWindow = True
-            proc.Start()
+            Using proc As New Process()
+                proc.StartInfo.FileName = aaptPath
+                proc.StartInfo.Arguments = "dump badging """ & apkPath & """"
+                proc.StartInfo.RedirectStandardOutput = True
+                proc.StartInfo.RedirectStandardError = True
+                proc.StartInfo.UseShellExecute = False
+                proc.StartInfo.CreateNoWindow = True
+                proc.Start()
 
-            ' Stdout and stderr are both gathered into one text so the line scan below sees
-            ' everything aapt printed.
-            result.AppendLine(proc.StandardOutput.ReadToEnd())
-            result.AppendLine(proc.StandardError.ReadToEnd())
-            proc.WaitForExit()
+                ' Stdout and stderr are both gathered into one text so the line scan below sees
+                ' everything aapt printed; stderr is read while stdout is, so neither pipe fills.
+                Dim errorText = proc.StandardError.ReadToEndAsync()
+                result.AppendLine(proc.StandardOutput.ReadToEnd())
+                result.AppendLine(errorText.Result)
+                proc.WaitForExit()
+            End Using
         Catch ex As Exception
             Return ""
         End Try

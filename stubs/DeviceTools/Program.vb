@@ -214,8 +214,9 @@ Module Program
         Dim psi As New ProcessStartInfo("aapt", "dump badging """ & args(2) & """") With {
             .UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
         Using proc = Process.Start(psi)
+            Dim errorText = proc.StandardError.ReadToEndAsync()
             Console.Write(proc.StandardOutput.ReadToEnd())
-            Console.Error.Write(proc.StandardError.ReadToEnd())
+            Console.Error.Write(errorText.Result)
             proc.WaitForExit()
             Return proc.ExitCode
         End Using
