@@ -381,20 +381,18 @@ Partial Public Class FormMain
                 Next
 
                 ' TAMPILKAN PROGRESS FLASHING
-                Dim progressInfo As New System.Diagnostics.Stopwatch()
-                progressInfo.Start()
+                Dim flashStopwatch As New System.Diagnostics.Stopwatch()
+                flashStopwatch.Start()
 
                 ' exitCode starts at 0 and is read after the call as part of the success test.
                 Dim exitCode As Integer = 0
-                Dim resultUnlock As String = FastbootHelper.RunFlashFastbootCommand(partition, path, exitCode)
+                Dim flashResult As String = FastbootHelper.RunFlashFastbootCommand(partition, path, exitCode)
 
-                progressInfo.Stop()
-                Dim elapsedTime = progressInfo.Elapsed
-                Dim durationSeconds As Double = elapsedTime.TotalSeconds
-                Dim durationText As String = durationSeconds.ToString("0.0")
+                flashStopwatch.Stop()
+                Dim durationText As String = flashStopwatch.Elapsed.TotalSeconds.ToString("0.0")
 
                 ' DETEKSI STATUS
-                Dim lowerResult As String = resultUnlock.ToLower()
+                Dim lowerResult As String = flashResult.ToLower()
                 ' Any one of the words counts, and "ok" also matches "okay" or any word containing
                 ' "ok"; the exit code must be 0 as well, since a failed write still prints its
                 ' sending and writing lines.
@@ -641,19 +639,6 @@ Partial Public Class FormMain
         ' Device Current Slot
         Dim slot = GetFastbootVar("current-slot").ToLower()
 
-        If unlocked = "YES" Then
-            unlocked = "YES"
-        End If
-        If unlocked = "NO" Then
-            unlocked = "NO"
-        End If
-        If security = "YES" Then
-            security = "YES"
-        End If
-        If security = "NO" Then
-            security = "NO"
-        End If
-
         ' UNLOCKED needs both secure NO and unlocked YES. A "-" in either gives LOCKED.
         If security = "NO" And unlocked = "YES" Then
             UnlockedAdnl.Text = "UNLOCKED"
@@ -667,7 +652,7 @@ Partial Public Class FormMain
         ElseIf slot = "b" Then
             togSlot.Checked = False
         Else
-            CType(togSlot, Control).Enabled = False
+            togSlot.Enabled = False
         End If
 
         ' For example, "a" becomes "SLOT A". Anything other than a or b becomes "-".
