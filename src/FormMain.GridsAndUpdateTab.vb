@@ -133,7 +133,7 @@ Partial Public Class FormMain
     End Sub
 
 
-    Private Sub Form1_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub FormMain_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         If insertWatcher IsNot Nothing Then insertWatcher.Stop()
         If removeWatcher IsNot Nothing Then removeWatcher.Stop()
 
@@ -477,14 +477,12 @@ Partial Public Class FormMain
             "Erase Data",
             "Erase Cache"}
 
-            ' Color.Empty makes AppendLogColored choose the colour from the status: Lime for
-            ' "Success", Red for anything else.
-            Dim warnaTeks = Color.Empty
-
             For i = 0 To cmdsErase.Length - 1
                 Dim resultCmd = FastbootHelper.RunUpdateCommand(cmdsErase(i))
                 Dim isOKEras = helper.IsSuccess(resultCmd)
-                AppendLogColoredThreadSafe(displayErase(i), If(Not isOKEras, "Failed", "Success"), warnaTeks)
+                ' Color.Empty makes AppendLogColored choose the colour from the status: Lime for
+                ' "Success", Red for anything else.
+                AppendLogColoredThreadSafe(displayErase(i), If(Not isOKEras, "Failed", "Success"), Color.Empty)
                 logBuilder.AppendLine($"{displayErase(i)}.....{If(Not isOKEras, "Failed", "Success")}")
 
                 ' With the 1.5 s pause after each of the five commands, the erase block takes at
@@ -525,12 +523,12 @@ Partial Public Class FormMain
             sw.Start()
 
             Dim exitCode As Integer = 0
-            Dim result2 = FastbootHelper.RunFlashUpdateCommand(partitionName, filePath, exitCode)
+            Dim flashResult = FastbootHelper.RunFlashUpdateCommand(partitionName, filePath, exitCode)
 
             sw.Stop()
             Dim durasi As String = sw.Elapsed.TotalSeconds.ToString("0.0")
 
-            Dim output As String = result2.ToLower()
+            Dim output As String = flashResult.ToLower()
 
             ' Logikakan toleransi format output
             Dim isOkFormat As Boolean = output.Contains("finished") Or
@@ -574,12 +572,10 @@ Partial Public Class FormMain
             "Setenv Firstboot1",
             "Save Env"}
 
-            Dim warnaTeks = Color.Empty
-
             For i = 0 To cmdsEnv.Length - 1
                 Dim resultCmd = FastbootHelper.RunUpdateCommand(cmdsEnv(i))
                 Dim isOk = helper.IsSuccess(resultCmd)
-                AppendLogColoredThreadSafe(displayEnv(i), If(Not isOk, "Failed", "Success"), warnaTeks)
+                AppendLogColoredThreadSafe(displayEnv(i), If(Not isOk, "Failed", "Success"), Color.Empty)
                 logBuilder.AppendLine($"{displayEnv(i)}.....{If(Not isOk, "Failed", "Success")}")
 
                 Threading.Thread.Sleep(1500)
