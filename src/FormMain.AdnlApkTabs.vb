@@ -277,7 +277,6 @@ Partial Public Class FormMain
     ''' estimate. It runs aapt once per file on the calling thread.
     ''' </summary>
     Private Sub LoadAPKList()
-        Dim apkFiles As New List(Of String)
         Dim apkFolder As String = Path.Combine(Application.StartupPath, "Firmware\apk")
 
         If Not Directory.Exists(apkFolder) Then
@@ -291,8 +290,6 @@ Partial Public Class FormMain
 
         For Each f In files
             If File.Exists(f) Then
-                apkFiles.Add(f)
-
                 Dim fi As New FileInfo(f)
                 ' Example: 1,572,864 bytes / 1024 = 1,536 KB. N0 drops decimals and adds group
                 ' separators for the current culture.
@@ -327,7 +324,7 @@ Partial Public Class FormMain
 
     End Sub
 
-    Private Sub btnAddAPK_Click(sender As Object, e As EventArgs) Handles btnAddApk.Click
+    Private Sub btnAddApk_Click(sender As Object, e As EventArgs) Handles btnAddApk.Click
         Using ofd As New OpenFileDialog()
             ofd.Filter = "APK Files (*.apk)|*.apk"
             ofd.Multiselect = True
@@ -377,14 +374,14 @@ Partial Public Class FormMain
     ''' Deletes the checked files by the names in grid column 2, inside Firmware\apk. It then
     ''' reloads the list so the removed rows disappear.
     ''' </summary>
-    Private Sub btnRemoveAPK_Click(sender As Object, e As EventArgs) Handles btnRemoveApk.Click
+    Private Sub btnRemoveApk_Click(sender As Object, e As EventArgs) Handles btnRemoveApk.Click
         Dim apkFolder As String = Path.Combine(Application.StartupPath, "Firmware\apk")
         Dim anyChecked As Boolean = False
 
         For Each row As DataGridViewRow In DataGridView4.Rows
-            If row.Cells(1).Value = True Then ' Kolom Check
+            If row.Cells("colCheck").Value = True Then ' Kolom Check
                 anyChecked = True
-                Dim namaFileAPK As String = row.Cells(2).Value.ToString()
+                Dim namaFileAPK As String = row.Cells("colName").Value.ToString()
                 Dim fullPath As String = Path.Combine(apkFolder, namaFileAPK)
 
                 Try
@@ -445,8 +442,8 @@ Partial Public Class FormMain
             Dim apkPath As String = Path.Combine(Application.StartupPath, "Firmware\apk", fileName)
 
             ' Simulasi progress awal (estimasi)
-            For temp As Integer = 0 To 30 Step 10
-                bwInstallApk.ReportProgress(temp, row)
+            For pct As Integer = 0 To 30 Step 10
+                bwInstallApk.ReportProgress(pct, row)
                 Threading.Thread.Sleep(100)
             Next
 
@@ -512,15 +509,12 @@ Partial Public Class FormMain
             Dim oldLength As Integer = txtLogs.TextLength
             txtLogs.AppendText(prefix & statusText & Environment.NewLine)
 
-            ' 2. Hitung panjang baru setelah append
-            Dim newLength As Integer = txtLogs.TextLength
-
-            ' 3. Warnai hanya teks status
+            ' 2. Warnai hanya teks status
             txtLogs.Select(oldLength + prefix.Length, statusText.Length)
             txtLogs.SelectionColor = statusColor
             txtLogs.SelectionLength = 0
 
-            ' 4. Kembali ke akhir, WARNAI BEBAS EFEK SELEKSI
+            ' 3. Kembali ke akhir, WARNAI BEBAS EFEK SELEKSI
             txtLogs.Select(txtLogs.TextLength, 0)
             txtLogs.SelectionColor = txtLogs.ForeColor
             ' Tidak ada ScrollToCaret!

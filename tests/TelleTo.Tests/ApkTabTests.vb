@@ -52,7 +52,7 @@ Public Class ApkTabTests
             Dim files = {MakeApk(chosen, "baru.apk", "com.example.baru"), MakeApk(chosen, "satu.apk", "com.example.lain")}
 
             ' Picks the two files in the file dialog, as a person would, and presses Open.
-            AnswerModals(Sub() CallPrivate(form, "btnAddAPK_Click", form.btnAddApk, EventArgs.Empty),
+            AnswerModals(Sub() CallPrivate(form, "btnAddApk_Click", form.btnAddApk, EventArgs.Empty),
                          Sub(dialog)
                              Dim controls = AllControls(dialog)
                              controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = String.Join(" ", files.Select(Function(f) """" & f & """"))
@@ -68,7 +68,7 @@ Public Class ApkTabTests
     Public Sub Remove_DeletesTheTickedFiles()
         Using form = NewApkTab()
             form.DataGridView4.Rows.Cast(Of DataGridViewRow)().Single(Function(r) CStr(r.Cells("colName").Value) = "dua.apk").Cells("colCheck").Value = True
-            CallPrivate(form, "btnRemoveAPK_Click", form.btnRemoveApk, EventArgs.Empty)
+            CallPrivate(form, "btnRemoveApk_Click", form.btnRemoveApk, EventArgs.Empty)
             Assert.False(File.Exists(Path.Combine(apkFolder, "dua.apk")))
             Assert.Equal({"satu.apk com.example.satu"}, Listed(form))
         End Using
