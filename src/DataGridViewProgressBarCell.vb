@@ -24,7 +24,7 @@ Public Class DataGridViewProgressBarCell
             End If
             ' The bar is inset 2 px on each side. For a 104 px cell at 50, the bar is (104 - 4) *
             ' 0.5 = 50 px.
-            Dim progressWidth As Integer = CType(((cellBounds.Width - 4) * (CType(progressVal / 100, Double))), Integer)
+            Dim progressWidth As Integer = CType(((cellBounds.Width - 4) * (progressVal / 100)), Integer)
 
             ' Draw the progress bar
             Dim progressRect As New Rectangle(cellBounds.X + 2, cellBounds.Y + 2, progressWidth, cellBounds.Height - 4)
@@ -45,7 +45,7 @@ Public Class DataGridViewProgressBarCell
             g.FillRectangle(brushColor, progressRect)
 
             ' Draw the text value on top of the progress bar
-            Dim textValue As String = CType(progressVal, String) & "%"
+            Dim textValue As String = progressVal.ToString() & "%"
             Dim textSize As SizeF = g.MeasureString(textValue, cellStyle.Font)
             Dim textX As Single = cellBounds.X + (cellBounds.Width - textSize.Width) / 2
             Dim textY As Single = cellBounds.Y + (cellBounds.Height - textSize.Height) / 2

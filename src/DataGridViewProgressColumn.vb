@@ -41,12 +41,11 @@ Public Class DataGridViewProgressColumn
                 progressVal = System.Convert.ToInt32(value)
             End If
 
-            ' Despite its name, this is the filled width in pixels. For example, 40 on a 200 px
-            ' cell gives 80 px.
-            Dim percentage As Integer = CType(((progressVal / 100.0F) * cellBounds.Width), Integer)
+            ' The filled width in pixels. For example, 40 on a 200 px cell gives 80 px.
+            Dim filledWidth As Integer = CType(((progressVal / 100.0F) * cellBounds.Width), Integer)
 
             ' Draw the filled portion of the progress bar
-            graphics.FillRectangle(System.Drawing.Brushes.LightGreen, cellBounds.X + 1, cellBounds.Y + 2, percentage, cellBounds.Height - 4)
+            graphics.FillRectangle(System.Drawing.Brushes.LightGreen, cellBounds.X + 1, cellBounds.Y + 2, filledWidth, cellBounds.Height - 4)
 
             ' Draw the border of the progress bar
             graphics.DrawRectangle(System.Drawing.Pens.Gray, cellBounds.X + 1, cellBounds.Y + 2, cellBounds.Width - 3, cellBounds.Height - 4)
