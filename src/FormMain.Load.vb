@@ -149,7 +149,7 @@ Partial Public Class FormMain
             End If
 
             Dim httpContent As New StringContent(payload.ToString(), Encoding.UTF8, "application/json")
-            Dim putResponse As HttpResponseMessage = Await client.PutAsync(url, httpContent)
+            Await client.PutAsync(url, httpContent)
 
             File.AppendAllText("upload_debug.txt", logLine)
         Catch
